@@ -1,0 +1,65 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents optFallingEdge7 As System.Windows.Forms.RadioButton
+    Friend WithEvents btnClearDigitalInputTriggerStatus As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge0 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge0 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge1 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge1 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge2 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge2 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge3 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge3 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge4 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge4 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge5 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge5 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents optRisingEdge6 As System.Windows.Forms.RadioButton
+    Friend WithEvents optFallingEdge6 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents chkEnableFIFOBuffer As System.Windows.Forms.CheckBox
+    Friend WithEvents lvRecords As USB4IODemo.ListViewNF
+    Friend WithEvents Record As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Encoder0 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Encoder1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Encoder2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Encoder3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Input As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Timestamp As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TimeDifference As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Status0 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Status1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Status2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Status3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ADC0 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ADC1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ADC2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ADC3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents EStop As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblFIFOBufferCount As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents btnReadFIFOBuffer As System.Windows.Forms.Button
+    Friend WithEvents btnClearFIFOBuffer As System.Windows.Forms.Button
+    Friend WithEvents btnClearList As System.Windows.Forms.Button
+    Friend WithEvents chkCaptureEnabled0 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCaptureEnabled1 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCaptureEnabled2 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCaptureEnabled3 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents chkAutoReadFIFO As System.Windows.Forms.CheckBox
+
+End Class
