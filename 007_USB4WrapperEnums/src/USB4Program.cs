@@ -71,10 +71,10 @@ namespace USB4WrapperEnums
           USB4.EncoderControlMode mode2 = mode1;
           // Encoder 1 keeps every bit of mode1 and ORs in the extra masks, so its readback should
           // always contain mode1's bits plus these.
-          mode2 |= (USB4.EncoderControlMode)USB4.EncoderControlMode.OpenCollector_Ext2
-            | (USB4.EncoderControlMode)USB4.EncoderControlMode.Tc16
-            | (USB4.EncoderControlMode)USB4.EncoderControlMode.Tc8
-            | (USB4.EncoderControlMode)USB4.EncoderControlMode.Tc4;
+          mode2 |= (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerCaptureEnabled
+            | (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerDecrease
+            | (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerIncrease
+            | (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerIndex;
 
           short iDevIndex2 = 1;
           // Encoder 1 takes the uint overload, encoder 0 the enum overload; both receive the same
@@ -102,7 +102,7 @@ namespace USB4WrapperEnums
            */
 
           // Set the digital input configuration
-          USB4.DigitalInputTriggering digInputConfig_Write = USB4.DigitalInputTriggering.Di0PerfEvent_DiEnabled | USB4.DigitalInputTriggering.Di1MarkerEvent_DiEnabled | USB4.DigitalInputTriggering.PerfCount_2 | USB4.DigitalInputTriggering.MarkerCount_4;
+          USB4.DigitalInputTriggering digInputConfig_Write = USB4.DigitalInputTriggering.Bit0Enabled | USB4.DigitalInputTriggering.Bit1Enabled | USB4.DigitalInputTriggering.Bit0RisingEdge | USB4.DigitalInputTriggering.Bit1RisingEdge;
 
           myUSB4.SetDigitalInputTriggerConfig(digInputConfig_Write);
 
@@ -164,43 +164,43 @@ namespace USB4WrapperEnums
       USB4.EncoderControlMode result = (USB4.EncoderControlMode)0; //set the starting result to 0
 
       //test flags
-      if ((hexValue & 0x10u) == 0x10u) { result |= USB4.EncoderControlMode.MarkerQualified; }
+      if ((hexValue & 0x10u) == 0x10u) { result |= USB4.EncoderControlMode.IndexEnableOnMatch; }
 
       //test bits from the data sheet
-      if ((hexValue & 0x80u) == 0x80u) { result |= USB4.EncoderControlMode.SkipData; }
+      if ((hexValue & 0x80u) == 0x80u) { result |= USB4.EncoderControlMode.DataTriggerZero; }
       // Each of these single bits is tested independently, so any combination can appear in the
       // result; bits with no test here, such as 0x20, are dropped.
-      if ((hexValue & 0x100u) == 0x100u) { result |= USB4.EncoderControlMode.DisableMsf; }
-      if ((hexValue & 0x200u) == 0x200u) { result |= USB4.EncoderControlMode.FilterMsf; }
-      // PerformanceDataPresent is read back from bit 0x400 like any other flag.
-      if ((hexValue & 0x400u) == 0x400u) { result |= USB4.EncoderControlMode.PerformanceDataPresent; }
-      if ((hexValue & 0x800u) == 0x800u) { result |= USB4.EncoderControlMode.Tc4; }
-      if ((hexValue & 0x1000u) == 0x1000u) { result |= USB4.EncoderControlMode.Tc8; }
-      if ((hexValue & 0x2000u) == 0x2000u) { result |= USB4.EncoderControlMode.Tc16; }
+      if ((hexValue & 0x100u) == 0x100u) { result |= USB4.EncoderControlMode.DataTriggerMatch; }
+      if ((hexValue & 0x200u) == 0x200u) { result |= USB4.EncoderControlMode.DataTriggerRollover; }
+      // DataTriggerRollunder is read back from bit 0x400 like any other flag.
+      if ((hexValue & 0x400u) == 0x400u) { result |= USB4.EncoderControlMode.DataTriggerRollunder; }
+      if ((hexValue & 0x800u) == 0x800u) { result |= USB4.EncoderControlMode.DataTriggerIndex; }
+      if ((hexValue & 0x1000u) == 0x1000u) { result |= USB4.EncoderControlMode.DataTriggerIncrease; }
+      if ((hexValue & 0x2000u) == 0x2000u) { result |= USB4.EncoderControlMode.DataTriggerDecrease; }
 
       //count termination
-      if ((hexValue & 0xC000u) == 0xC000u) { result |= USB4.EncoderControlMode.CountTerminationA0_B0; }
-      else if ((hexValue & 0x4000u) == 0x4000u) { result |= USB4.EncoderControlMode.CountTerminationA1_B0; }
-      else if ((hexValue & 0x8000u) == 0x8000u) { result |= USB4.EncoderControlMode.CountTerminationA0_B1; }
+      if ((hexValue & 0xC000u) == 0xC000u) { result |= USB4.EncoderControlMode.QuadratureX4; }
+      else if ((hexValue & 0x4000u) == 0x4000u) { result |= USB4.EncoderControlMode.QuadratureX1; }
+      else if ((hexValue & 0x8000u) == 0x8000u) { result |= USB4.EncoderControlMode.QuadratureX2; }
 
       //latch edge
-      if ((hexValue & 0x30000u) == 0x30000u) { result |= USB4.EncoderControlMode.LatchEdgeA0_B0; }
-      else if ((hexValue & 0x10000u) == 0x10000u) { result |= USB4.EncoderControlMode.LatchEdgeA1_B0; }
-      else if ((hexValue & 0x20000u) == 0x20000u) { result |= USB4.EncoderControlMode.LatchEdgeA0_B1; }
+      if ((hexValue & 0x30000u) == 0x30000u) { result |= USB4.EncoderControlMode.CounterModeModuloN; }
+      else if ((hexValue & 0x10000u) == 0x10000u) { result |= USB4.EncoderControlMode.CounterModeRangeLimit; }
+      else if ((hexValue & 0x20000u) == 0x20000u) { result |= USB4.EncoderControlMode.CounterModeNonRecycle; }
 
       //latch control
-      if ((hexValue & 0x40000u) == 0x40000u) { result |= USB4.EncoderControlMode.LatchControlA1_B0; }
+      if ((hexValue & 0x40000u) == 0x40000u) { result |= USB4.EncoderControlMode.CounterEnabled; }
       // Bits 0x40000, 0x80000 and 0x100000 are tested independently, so a readback with more than
       // one of them set gets every matching latch-control mask.
-      if ((hexValue & 0x80000u) == 0x80000u) { result |= USB4.EncoderControlMode.LatchControlA0_B1; }
-      if ((hexValue & 0x100000u) == 0x100000u) { result |= USB4.EncoderControlMode.LatchControlA0_B0; }
+      if ((hexValue & 0x80000u) == 0x80000u) { result |= USB4.EncoderControlMode.InvertBDirection; }
+      if ((hexValue & 0x100000u) == 0x100000u) { result |= USB4.EncoderControlMode.IndexEnabled; }
 
       //open collector
-      if ((hexValue & 0x200000u) == 0x200000u) { result |= USB4.EncoderControlMode.OpenCollector_Ext1; }
+      if ((hexValue & 0x200000u) == 0x200000u) { result |= USB4.EncoderControlMode.IndexInvert; }
       // The three open-collector bits are independent, so a value like 0xE00000 maps to all three
       // masks at once.
-      if ((hexValue & 0x400000u) == 0x400000u) { result |= USB4.EncoderControlMode.OpenCollector_Ext0; }
-      if ((hexValue & 0x800000u) == 0x800000u) { result |= USB4.EncoderControlMode.OpenCollector_Ext2; }
+      if ((hexValue & 0x400000u) == 0x400000u) { result |= USB4.EncoderControlMode.IndexPresetOn; }
+      if ((hexValue & 0x800000u) == 0x800000u) { result |= USB4.EncoderControlMode.DataTriggerCaptureEnabled; }
 
       // Only the bits tested above reach the result; every other bit in hexValue is ignored.
       return result;
