@@ -12,6 +12,6 @@ stubs/USB4/libUSB4.so: stubs/USB4/usb4.c
 	gcc -shared -fPIC -O2 -Wall -o $@ $<
 
 test: all
-	XDG_CONFIG_HOME=$$(mktemp -d) mono $(RUNNER) Tests/CSharp/bin/Debug/USB4.Tests.dll Tests/VisualBasic/bin/Debug/USB4.VBTests.dll -parallel none
+	XDG_CONFIG_HOME=$$(mktemp -d) mono $(RUNNER) Tests/CSharp/bin/Debug/USB4.Tests.dll Tests/VisualBasic/bin/Debug/USB4.VBTests.dll -parallel none -noappdomain
 
 .PHONY: all test

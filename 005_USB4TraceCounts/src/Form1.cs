@@ -88,10 +88,6 @@ namespace USB4TraceCounts
 
          try
          {
-            chkInvertX.Checked = USB4TraceCounts.Properties.Settings.Default.Invert0;
-            chkInvertY.Checked = USB4TraceCounts.Properties.Settings.Default.Invert1;
-            chkInvertEncoder2.Checked = USB4TraceCounts.Properties.Settings.Default.Invert2;
-            chkInvertEncoder3.Checked = USB4TraceCounts.Properties.Settings.Default.Invert3;
             chkIncludeAllFields.Checked = USB4TraceCounts.Properties.Settings.Default.IncludeAllFIFOFields;
             txtLogFileName.Text = USB4TraceCounts.Properties.Settings.Default.LogFile;
 
@@ -129,6 +125,12 @@ namespace USB4TraceCounts
                   mUSB4.SetCaptureEnabled(i, true);  //enable fifo buffer
                }
             }
+
+            // Restored after the board's channels are set forward, so a kept inversion reaches the board.
+            chkInvertX.Checked = USB4TraceCounts.Properties.Settings.Default.Invert0;
+            chkInvertY.Checked = USB4TraceCounts.Properties.Settings.Default.Invert1;
+            chkInvertEncoder2.Checked = USB4TraceCounts.Properties.Settings.Default.Invert2;
+            chkInvertEncoder3.Checked = USB4TraceCounts.Properties.Settings.Default.Invert3;
 
             btnResetCounts.Enabled = true;
             chkInvertX.Enabled = true;

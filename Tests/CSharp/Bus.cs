@@ -29,7 +29,7 @@ namespace USB4.Tests
         /// <summary>Runs a console program of the tests' folder under Mono, presses a key for it, returns what it printed.</summary>
         public static string Run(string program)
         {
-            var start = new System.Diagnostics.ProcessStartInfo("mono", System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, program))
+            var start = new System.Diagnostics.ProcessStartInfo("mono", System.IO.Path.Combine(System.IO.Path.GetDirectoryName(typeof(Bus).Assembly.Location), program))
             {
                 UseShellExecute = false,
                 RedirectStandardInput = true,
