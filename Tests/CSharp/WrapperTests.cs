@@ -86,8 +86,10 @@ namespace USB4.Tests
             Assert.False(usb4.SetCounterMode(1, 4));
             Assert.Equal(USB4Wrapper.USB4.INVALID_COUNTER_MODE, usb4.LastError);
             Assert.True(usb4.GetControlMode(1, out mode));
-            Assert.Equal((uint)(USB4Wrapper.USB4.EncoderControlMode.InvertBDirection | USB4Wrapper.USB4.EncoderControlMode.QuadratureX4 | USB4Wrapper.USB4.EncoderControlMode.CounterModeNonRecycle), mode);
+            Assert.Equal((uint)(USB4Wrapper.USB4.EncoderControlMode.InvertBDirection | USB4Wrapper.USB4.EncoderControlMode.QuadratureX4 | USB4Wrapper.USB4.EncoderControlMode.CounterModeNonRecycle
+                | USB4Wrapper.USB4.EncoderControlMode.DataTriggerIncrease | USB4Wrapper.USB4.EncoderControlMode.DataTriggerDecrease), mode);
             USB4Wrapper.USB4.EncoderControlMode typed;
+            Assert.True(usb4.SetControlMode(2, 0u));
             Assert.False(usb4.GetControlMode(2, out typed));
             Assert.True(usb4.SetControlMode(2, USB4Wrapper.USB4.EncoderControlMode.DataTriggerCaptureEnabled));
             bool flag;
@@ -119,7 +121,7 @@ namespace USB4.Tests
         {
             Assert.True(usb4.EnableFIFOBuffer());
             Assert.True(usb4.IsFIFOEnabled());
-            Assert.True(usb4.SetCaptureEnabled(0, true) && usb4.SetTriggerOnIncrease(0, true));
+            Assert.True(usb4.SetCaptureEnabled(0, true) && usb4.SetTriggerOnDecrease(0, false));
             Bus.Set("3 99 200 300 400 5 0 10 20 30 40", "7 1 2 3 4 0 1");
             Assert.True(usb4.IsFIFOBufferEmpty());
             Bus.Set("3 101 200 300 400 5 0 10 20 30 40", "7 1 2 3 4 0 1");

@@ -108,6 +108,7 @@ static const int ENC_BASE[MAX_ENCODERS] = { 0x00, 0x08, 0x10, 0x30 };
 #define ID_DAY 1
 #define ID_YEAR 2020
 #define FACTORY_SAMPLING_RATE_MULTIPLIER 48000u /* ticks between acquisition samples: 1 ms */
+#define FACTORY_CONTROL (CTL_TRIGGER_ON_INCREASE | CTL_TRIGGER_ON_DECREASE) /* a captured move in either way is buffered */
 
 typedef struct { /* FIFOBufferRecord as USB4.cs lays it out */
     uint8_t Header[6];
@@ -175,10 +176,12 @@ static int isParameter(int r)
 
 static void factory(Board *b)
 {
-    int r;
+    int r, e;
     for (r = 0; r < NREG; r++)
         if (isParameter(r))
             b->reg[r] = 0;
+    for (e = 0; e < MAX_ENCODERS; e++)
+        enc(b, e)[CONTROL] = FACTORY_CONTROL;
     memset(&b->set, 0, sizeof b->set);
     b->set.moduleAddress = (uint8_t)b->key;
     b->reg[SAMPLING_RATE_MULTIPLIER_REGISTER] = FACTORY_SAMPLING_RATE_MULTIPLIER;
