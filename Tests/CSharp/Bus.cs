@@ -18,6 +18,14 @@ namespace USB4.Tests
             else File.Move(Path + ".new", Path);
         }
 
+        /// <summary>Takes the boards of the last test off the bus, then puts these on it, so they start fresh.</summary>
+        public static void Fresh(params string[] boards)
+        {
+            Set();
+            new USB4Wrapper.USB4().Initialize();
+            Set(boards);
+        }
+
         /// <summary>A control or field of a form that the tests' assembly can't name.</summary>
         public static T Control<T>(object form, string name)
         {

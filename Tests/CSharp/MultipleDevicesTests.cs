@@ -15,9 +15,7 @@ namespace USB4.Tests
 
         public MultipleDevicesTests()
         {
-            Bus.Set();
-            new USB4Wrapper.USB4().Initialize();
-            Bus.Set("1 10 20 30 40 3", "2 5 6 7 8 255");
+            Bus.Fresh("1 10 20 30 40 3", "2 5 6 7 8 255");
             form.Show();
         }
 

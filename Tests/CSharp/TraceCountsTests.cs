@@ -16,9 +16,7 @@ namespace USB4.Tests
 
         public TraceCountsTests()
         {
-            Bus.Set();
-            board.Initialize();
-            Bus.Set("0 0 0 0 0");
+            Bus.Fresh("0 0 0 0 0");
             form = Start();
         }
 

@@ -13,9 +13,7 @@ namespace USB4.Tests
 
         public WrapperTests()
         {
-            Bus.Set();
-            usb4.Initialize();  // the boards of the last test go, so these start fresh
-            Bus.Set("3 100 200 300 400 5 0 10 20 30 40", "7 1 2 3 4 0 1");
+            Bus.Fresh("3 100 200 300 400 5 0 10 20 30 40", "7 1 2 3 4 0 1");
             Assert.True(usb4.Initialize());
         }
 

@@ -8,9 +8,7 @@ Public Class HelloWorldDemoTests
     Private ReadOnly mBoard As New USB4Wrapper.USB4
 
     Public Sub New()
-        Bus.Set()
-        mBoard.Initialize()
-        Bus.Set("0 10 20 30 40")
+        Bus.Fresh("0 10 20 30 40")
         mForm = New Form1
         mForm.Show()
         mBoard.Initialize()

@@ -8,9 +8,7 @@ Public Class IODemoTests
     Private ReadOnly mBoard As New USB4Wrapper.USB4
 
     Public Sub New()
-        Bus.Set()
-        mBoard.Initialize()
-        Bus.Set("0 10 20 30 40 5 0 100 200 300 400")
+        Bus.Fresh("0 10 20 30 40 5 0 100 200 300 400")
         mForm = New Form1
         mForm.Show()
         mBoard.Initialize()

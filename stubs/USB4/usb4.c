@@ -481,6 +481,22 @@ CONTROL_BIT(TriggerOnIndex, CTL_TRIGGER_ON_INDEX)
 CONTROL_BIT(TriggerOnIncrease, CTL_TRIGGER_ON_INCREASE)
 CONTROL_BIT(TriggerOnDecrease, CTL_TRIGGER_ON_DECREASE)
 
+/* Registers that a Get, or a Set and Get pair, reach as they stand. */
+#define ENCODER_REGISTER(Name, r) \
+    EXPORT short USB4_Set##Name(short d, short e, uint32_t v) { ENC(d, e); enc(b, e)[r] = v; END(SUCCESS); } \
+    EXPORT short USB4_Get##Name(short d, short e, uint32_t *v) { ENC(d, e); *v = enc(b, e)[r]; END(SUCCESS); }
+#define GET_REGISTER(Name, r) \
+    EXPORT short USB4_Get##Name(short d, uint32_t *v) { DEV(d); *v = b->reg[r]; END(SUCCESS); }
+#define REGISTER(Name, r) \
+    EXPORT short USB4_Set##Name(short d, uint32_t v) { DEV(d); b->reg[r] = v; END(SUCCESS); } \
+    GET_REGISTER(Name, r)
+ENCODER_REGISTER(ControlMode, CONTROL)
+ENCODER_REGISTER(PresetValue, PRESET)
+REGISTER(SamplesToCollect, SAMPLES_TO_COLLECT_REGISTER)
+REGISTER(SamplingRateMultiplier, SAMPLING_RATE_MULTIPLIER_REGISTER)
+GET_REGISTER(SamplesRemaining, SAMPLES_REMAINING_TO_COLLECT_REGISTER)
+GET_REGISTER(SamplingRateCounter, SAMPLING_RATE_COUNTER_REGISTER)
+
 /* Forward is the count direction bit cleared. */
 EXPORT short USB4_SetForward(short d, short e, int forward) { return setBit(d, e, CTL_COUNT_DIRECTION, !forward); }
 EXPORT short USB4_GetForward(short d, short e, int *forward)
@@ -509,18 +525,6 @@ EXPORT short USB4_GetMultiplier(short d, short e, short *m) { return getField(d,
 EXPORT short USB4_SetCounterMode(short d, short e, uint16_t m) { return setField(d, e, CTL_COUNTER_MODE_SHIFT, m, INVALID_COUNTER_MODE); }
 EXPORT short USB4_GetCounterMode(short d, short e, short *m) { return getField(d, e, CTL_COUNTER_MODE_SHIFT, m); }
 
-EXPORT short USB4_SetControlMode(short d, short e, uint32_t mode)
-{
-    ENC(d, e);
-    enc(b, e)[CONTROL] = mode;
-    END(SUCCESS);
-}
-EXPORT short USB4_GetControlMode(short d, short e, uint32_t *mode)
-{
-    ENC(d, e);
-    *mode = enc(b, e)[CONTROL];
-    END(SUCCESS);
-}
 
 /* Counts, preset, match and status */
 
@@ -541,18 +545,6 @@ EXPORT short USB4_PresetCount(short d, short e)
 {
     ENC(d, e);
     enc(b, e)[COUNTER] = enc(b, e)[PRESET] & MAX_COUNT;
-    END(SUCCESS);
-}
-EXPORT short USB4_SetPresetValue(short d, short e, uint32_t v)
-{
-    ENC(d, e);
-    enc(b, e)[PRESET] = v;
-    END(SUCCESS);
-}
-EXPORT short USB4_GetPresetValue(short d, short e, uint32_t *v)
-{
-    ENC(d, e);
-    *v = enc(b, e)[PRESET];
     END(SUCCESS);
 }
 EXPORT short USB4_SetMatch(short d, short e, uint32_t v)
@@ -731,42 +723,6 @@ EXPORT short USB4_ReadFIFOBufferStruct(short d, uint32_t *size, Record *records,
 
 /* Acquisition */
 
-EXPORT short USB4_SetSamplesToCollect(short d, uint32_t n)
-{
-    DEV(d);
-    b->reg[SAMPLES_TO_COLLECT_REGISTER] = n;
-    END(SUCCESS);
-}
-EXPORT short USB4_GetSamplesToCollect(short d, uint32_t *n)
-{
-    DEV(d);
-    *n = b->reg[SAMPLES_TO_COLLECT_REGISTER];
-    END(SUCCESS);
-}
-EXPORT short USB4_GetSamplesRemaining(short d, uint32_t *n)
-{
-    DEV(d);
-    *n = b->reg[SAMPLES_REMAINING_TO_COLLECT_REGISTER];
-    END(SUCCESS);
-}
-EXPORT short USB4_SetSamplingRateMultiplier(short d, uint32_t m)
-{
-    DEV(d);
-    b->reg[SAMPLING_RATE_MULTIPLIER_REGISTER] = m;
-    END(SUCCESS);
-}
-EXPORT short USB4_GetSamplingRateMultiplier(short d, uint32_t *m)
-{
-    DEV(d);
-    *m = b->reg[SAMPLING_RATE_MULTIPLIER_REGISTER];
-    END(SUCCESS);
-}
-EXPORT short USB4_GetSamplingRateCounter(short d, uint32_t *n)
-{
-    DEV(d);
-    *n = b->reg[SAMPLING_RATE_COUNTER_REGISTER];
-    END(SUCCESS);
-}
 EXPORT short USB4_StartAcquisition(short d)
 {
     DEV(d);
