@@ -224,16 +224,17 @@ Partial Class Form1
         lvRecords.BeginUpdate()
         For i As Integer = 0 To size - 1
             Dim record As USB4Wrapper.USB4.FIFOBufferRecord = records(i)
-            Dim time As Double = record.Time * USB4Wrapper.USB4.USB4_TIMESTAMP_NS_DELTA
+            ' The stamps' difference modulo 2^32 stays right when the 32-bit stamp wraps.
+            Dim difference As Double = ((CLng(record.Time) - CLng(mPreviousTime)) And &HFFFFFFFFL) * USB4Wrapper.USB4.USB4_TIMESTAMP_NS_DELTA
             mRecordCount += 1UI
             Dim item As New ListViewItem(mRecordCount.ToString)
             item.SubItems.AddRange(New String() {
                 record.Count(0).ToString, record.Count(1).ToString, record.Count(2).ToString, record.Count(3).ToString,
-                record.Input.ToString, record.Time.ToString, (time - mPreviousTime).ToString("0.000000"),
+                record.Input.ToString, record.Time.ToString, difference.ToString("0.000000"),
                 record.Status(0).ToString, record.Status(1).ToString, record.Status(2).ToString, record.Status(3).ToString,
                 record.ADC(0).ToString, record.ADC(1).ToString, record.ADC(2).ToString, record.ADC(3).ToString,
                 record.EStop.ToString})
-            mPreviousTime = time
+            mPreviousTime = record.Time
             lvRecords.Items.Add(item)
         Next
         While lvRecords.Items.Count > mMaxListCount

@@ -1294,7 +1294,7 @@ Partial Class Form1
         'Timestamp
         '
         Me.Timestamp.Text = "Time Stamp"
-        Me.Timestamp.Width = 70
+        Me.Timestamp.Width = 90
         '
         'TimeDifference
         '

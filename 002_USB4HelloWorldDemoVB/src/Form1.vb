@@ -72,6 +72,13 @@ Public Class Form1
             txtPreset2.Text = My.Settings.Preset2
             txtPreset3.Text = My.Settings.Preset3
 
+            'Write the values shown to the board, also where a box kept its designer text
+            For Each txtBox As TextBox In {txtControl0, txtControl1, txtControl2, txtControl3}
+                txtControl_TextChanged(txtBox, EventArgs.Empty)
+            Next
+            For Each txtBox As TextBox In {txtPreset0, txtPreset1, txtPreset2, txtPreset3}
+                txtPreset_TextChanged(txtBox, EventArgs.Empty)
+            Next
 
             txtLogFileName.Text = My.Settings.LogFileName
             If txtLogFileName.Text.Length = 0 Then
@@ -340,10 +347,11 @@ Public Class Form1
                 Dim strBuf As StringBuilder = New StringBuilder
 
                 'Print Header/Column Names
-                strBuf.Append("TimeStamp")
+                strBuf.Append("SampleNo")
                 For iCounter = 0 To 3
                     strBuf.Append(", Encoder" & iCounter.ToString)
                 Next iCounter
+                strBuf.Append(", TimeStamp")
 
                 'Write Counts to file
                 mEncoderDataStreamWriter.WriteLine(strBuf)

@@ -68,6 +68,7 @@ namespace USB4TraceCounts
       /// Running RecNo for the log, reset to 0 on each Start Capture.
       /// </summary>
       private uint mSamplesCollected = 0;
+      private uint mPreviousTimeStamp = 0;
       private StreamWriter mFile = null;
       private bool mCollectingData = false;
 
@@ -93,7 +94,7 @@ namespace USB4TraceCounts
 
             mUSB4 = new USB4();
             mCounts = new uint[4];
-            mScaledValues = new uint[4];
+            mScaledValues = new uint[] { 499, 499, 499, 499 };
 
             if (mUSB4.Initialize())
             {
@@ -242,13 +243,11 @@ namespace USB4TraceCounts
          }
          else
          {
-            // mCounts still holds the previous counts here, so the point added is the last shown
-            // position and the path trails one update behind. The update loop below must stay
-            // after this. The cast turns counts above int.MaxValue negative, e.g. 4294967295
-            // becomes -1.
+            // The point added is the new position. The cast turns counts above int.MaxValue
+            // negative, e.g. 4294967295 becomes -1.
             if ((mCounts[0] != args.Counts[0]) || (mCounts[1] != args.Counts[1]))
             {
-               mCoordinates.Add(new Point((int)mCounts[0], (int)mCounts[1]));
+               mCoordinates.Add(new Point((int)args.Counts[0], (int)args.Counts[1]));
                picCanvas.Refresh();
             }
 
@@ -476,9 +475,9 @@ namespace USB4TraceCounts
       }
 
       /// <summary>
-      /// Drains all buffered records to the log in one pass. RecNo continues from mSamplesCollected
-      /// across calls. On any exception the file is closed and the count reset, so later passes
-      /// write nothing until capture is started again.
+      /// Drains the buffered records to the log, at most FIFO_BUFFER_ARRAY_SIZE a pass. RecNo
+      /// continues from mSamplesCollected across calls. On any exception the file is closed and the
+      /// count reset, so later passes write nothing until capture is started again.
       /// </summary>
       private void SaveCollectedDataToFile()
       {
@@ -489,21 +488,19 @@ namespace USB4TraceCounts
                //Read out the fifo buffer values
                mUSB4.GetFIFOBufferCount(out mFIFOBufferCount);
 
-               // Nothing is written in this pass unless the whole buffered count was read in one
-               // call.
+               // One pass reads at most what the arrays hold; the rest follow on the next count
+               // change.
+               mFIFOBufferCount = Math.Min(mFIFOBufferCount, (uint)FIFO_BUFFER_ARRAY_SIZE);
                if (ReadFIFOBuffer((int)mFIFOBufferCount, 0))
                {
-                  // Starting from the first record makes the first difference in every batch 0.
-                  // The difference is in timestamp ticks, not seconds: 48000 ticks is 1 ms. The
-                  // subtraction is done in long, so a timestamp that wraps past uint.MaxValue
-                  // gives a negative difference.
-                  long previousTimeStamp = uiTimeStampArray[0];
-                  long timeDiffInSeconds;
+                  double timeDiffInSeconds;
 
                   for (uint i = 0; i < mFIFOBufferCount; i++)
                   {
-                     timeDiffInSeconds = uiTimeStampArray[i] - previousTimeStamp;
-                     previousTimeStamp = uiTimeStampArray[i];
+                     // Seconds from the previous record of this capture, 0 for its first. The
+                     // unsigned difference stays right when the timestamp wraps past uint.MaxValue.
+                     timeDiffInSeconds = mSamplesCollected == 0 ? 0 : unchecked(uiTimeStampArray[i] - mPreviousTimeStamp) * USB4_TIMESTAMP_NS_DELTA;
+                     mPreviousTimeStamp = uiTimeStampArray[i];
                      mSamplesCollected += 1;
 
                      if (chkIncludeAllFields.Checked)
@@ -515,7 +512,7 @@ namespace USB4TraceCounts
                                        uiCount3Array[i].ToString() + '\t' +
                                        yInputArray[i].ToString() + '\t' +
                                        uiTimeStampArray[i].ToString() + '\t' +
-                                       timeDiffInSeconds.ToString() + '\t' +
+                                       timeDiffInSeconds.ToString("F9") + '\t' +
                                        yStatus0Array[i].ToString() + '\t' +
                                        yStatus1Array[i].ToString() + '\t' +
                                        yStatus2Array[i].ToString() + '\t' +
@@ -581,9 +578,7 @@ namespace USB4TraceCounts
             MessageBox.Show("Failed to read FIFO buffer: \n" + ex.Message);
          }
 
-         // True only when the device read succeeded and returned exactly recordsToRead records. A
-         // larger request is clamped to FIFO_BUFFER_ARRAY_SIZE, so it can never match, e.g. 12000
-         // buffered becomes a 10000 request and returns false.
+         // True only when the device read succeeded and returned exactly recordsToRead records.
          return bReadSuccess && recordsToRead == recordsToReadFromArray;
       }
 

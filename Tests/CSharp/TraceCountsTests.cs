@@ -1,6 +1,7 @@
 using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using USB4TraceCounts;
 using Xunit;
@@ -46,7 +47,7 @@ namespace USB4.Tests
             Assert.True(Shows("lblEncoder0", "10") && Shows("lblEncoder1", "20") && Shows("lblEncoder3", "4"));
             Bus.Set("0 30 50 3 4");
             Assert.True(Shows("lblEncoder1", "50"));
-            Assert.Equal(new[] { new Point(0, 0), new Point(10, 20) }, Path());
+            Assert.Equal(new[] { new Point(10, 20), new Point(30, 50) }, Path());
             Click("btnClearCanvas");
             Assert.Empty(Path());
         }
@@ -81,6 +82,7 @@ namespace USB4.Tests
             Assert.Equal("Collecting Data...", Get<ToolStripStatusLabel>("toolStripStatusLabel1").Text);
             Bus.Set("0 1 0 0 0");
             Assert.True(Shows("lblSamplesCollected", "1"));
+            System.Threading.Thread.Sleep(300);
             Bus.Set("0 1 2 0 0");
             Assert.True(Shows("lblSamplesCollected", "2"));
             Click("btnStopLogging");
@@ -90,22 +92,44 @@ namespace USB4.Tests
             string[] lines = File.ReadAllLines(logFile);
             Assert.Equal(3, lines.Length);
             Assert.StartsWith("RecNo\tEncoder0\tEncoder1\tEncoder2\tEncoder3\tInput\tTimeStamp (1unit=0.000000021seconds)\tTimeDiffInSeconds\tStatus0", lines[0]);
-            Assert.Matches("^1\t1\t0\t0\t0\t0\t[0-9]+\t0\t([0-9]+\t){8}0$", lines[1]);
-            Assert.Matches("^2\t1\t2\t0\t0\t0\t[0-9]+\t0\t", lines[2]);
+            Assert.Matches("^1\t1\t0\t0\t0\t0\t[0-9]+\t0.000000000\t([0-9]+\t){8}0$", lines[1]);
+            Assert.Matches("^2\t1\t2\t0\t0\t0\t", lines[2]);
+            string[] first = lines[1].Split('\t'), second = lines[2].Split('\t');
+            double seconds = (uint.Parse(second[6]) - uint.Parse(first[6])) / 48000000.0;
+            Assert.InRange(seconds, 0.3, 5);
+            Assert.Equal(seconds.ToString("F9"), second[7]);
         }
 
         [Fact]
-        public void WritesNothingOfAPassThatCannotReadTheWholeBufferAtOnce()
+        public void CapturesMoreRecordsThanOnePassHoldsInOrder()
         {
-            // 12000 records: the first pass reads 10000 of them, short of the count, and writes none; the next writes the 2000 left.
+            // 12000 records: the first pass writes the 10000 the arrays hold, the next the 2000 left.
             Get<TextBox>("txtLogFileName").Text = logFile;
             Click("btnStartLogging");
             Assert.True(board.SetSamplingRateMultiplier(1) && board.SetSamplesToCollect(12000) && board.StartAcquisition());
-            Assert.True(Shows("lblSamplesCollected", "2000"));
+            Assert.True(Shows("lblSamplesCollected", "12000"));
             Click("btnStopLogging");
             string[] lines = File.ReadAllLines(logFile);
-            Assert.Equal(2001, lines.Length);
-            Assert.StartsWith("2000\t", lines[2000]);
+            Assert.Equal(12001, lines.Length);
+            Assert.StartsWith("12000\t", lines[12000]);
+            uint[] stamps = lines.Skip(1).Select(line => uint.Parse(line.Split('\t')[6])).ToArray();
+            Assert.Equal(stamps.OrderBy(stamp => stamp), stamps);
+        }
+
+        [Fact]
+        public void StartsWithNoBoardAndDrawsTheLogFilesPath()
+        {
+            form.Close();
+            Bus.Set();
+            form = Start();
+            File.WriteAllLines(logFile, new[] { "RecNo\tEncoder0\tEncoder1\tEncoder2\tEncoder3\tInput\tTimeStamp", "1\t100\t100\t0\t0\t0\t5", "2\t300\t300\t0\t0\t0\t9" });
+            Get<TextBox>("txtLogFileName").Text = logFile;
+            Click("btnReadFile");
+            PictureBox canvas = Get<PictureBox>("picCanvas");
+            Bitmap drawn = new Bitmap(canvas.Width, canvas.Height);
+            canvas.DrawToBitmap(drawn, new Rectangle(0, 0, canvas.Width, canvas.Height));
+            Assert.Equal(Color.Blue.ToArgb(), drawn.GetPixel(210 * canvas.ClientSize.Width / 499, 210 * canvas.ClientSize.Height / 499).ToArgb());
+            Assert.False(Bus.Until(() => !form.Visible, 500));
         }
 
         [Fact]

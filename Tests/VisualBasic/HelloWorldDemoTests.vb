@@ -9,6 +9,7 @@ Public Class HelloWorldDemoTests
 
     Public Sub New()
         Bus.Fresh("0 10 20 30 40")
+        Global.USB4HelloWorldDemoVB.My.MySettings.Default.Reset()
         mForm = New Form1
         mForm.Show()
         mBoard.Initialize()
@@ -47,13 +48,11 @@ Public Class HelloWorldDemoTests
         Assert.Equal(&H80010UI, mode)
         Assert.Equal(1234UI, preset)
         Assert.True(mBoard.GetPresetValue(3S, preset))
-        Assert.Equal(0UI, preset)
+        Assert.Equal(499UI, preset)
     End Sub
 
     <Fact>
     Public Sub TurnsTheFIFOBufferOnAndShowsAndClearsItsCount()
-        mForm.txtControl0.Text = "0"
-        mForm.txtControl0.Text = "0087F000"
         mForm.chkEnableFIFOBuffer.Checked = True
         Assert.True(mBoard.IsFIFOEnabled())
         Assert.Equal("FIFO Buffer Enabled", mForm.lblStatus.Text)
@@ -71,8 +70,6 @@ Public Class HelloWorldDemoTests
     <Fact>
     Public Sub LogsFIFORecordsToTheFile()
         Dim logFile As String = Path.GetTempFileName()
-        mForm.txtControl0.Text = "0"
-        mForm.txtControl0.Text = "0087F000"
         LogFileName(mForm).Text = logFile
         Dim logging As CheckBox = Bus.Control(Of CheckBox)(mForm, "chkLogFIFODataToFile")
         logging.Checked = True
@@ -84,7 +81,7 @@ Public Class HelloWorldDemoTests
         logging.Checked = False
         Assert.False(mBoard.IsFIFOEnabled())
         Dim lines As String() = File.ReadAllLines(logFile)
-        Assert.Equal("TimeStamp, Encoder0, Encoder1, Encoder2, Encoder3", lines(0))
+        Assert.Equal("SampleNo, Encoder0, Encoder1, Encoder2, Encoder3, TimeStamp", lines(0))
         Assert.Matches("^1, 11, 20, 30, 40, [0-9]+$", lines(1))
         Assert.Matches("^2, 12, 20, 30, 40, [0-9]+$", lines(2))
 
@@ -106,9 +103,6 @@ Public Class HelloWorldDemoTests
             Assert.Equal("00040000", nextRun.txtControl1.Text)
             Assert.Equal("777", nextRun.txtPreset0.Text)
             Assert.Equal("/tmp/kept.txt", LogFileName(nextRun).Text)
-            nextRun.txtControl1.Text = "0087F000"
-            nextRun.txtPreset0.Text = "499"
-            LogFileName(nextRun).Text = ""
             nextRun.Close()
         End Using
     End Sub
