@@ -149,7 +149,7 @@ namespace USB4MultipleDevices
                 
                 // Read the input registers
                 mDevices[i].m_USBInput.ReadInputPortRegister(out inputValue);
-                lvItem.SubItems.Add(inputValue.ToString("X2"));
+                lvItem.SubItems.Add(inputValue.ToString("x2"));
                 mDevices[i].m_USBInput.OnCountChanged += new CountAndTimeChangeEventHandler(m_USBInput_OnCountChanged);
                 mDevices[i].m_USBInput.OnInputChanged += new ByteChangeEventHandler(m_USBInput_OnInputChanged);
 
@@ -186,8 +186,8 @@ namespace USB4MultipleDevices
         private void UpdateCounts(short deviceNo, UInt32[] counts)
         {
             // Encoder n is shown in sub-item 2 + n, since sub-items 0 and 1 hold the device number
-            // and address.
-            for (short i = 0; i < 4; i++)
+            // and address. An update queued by a board that a rescan removed has no row left.
+            for (short i = 0; (i < 4) && (deviceNo < lvDevices.Items.Count); i++)
             {
                 // Writing only changed cells avoids re-setting text on every 50 ms poll.
                 if (lvDevices.Items[deviceNo].SubItems[2 + i].Text != counts[i].ToString())
@@ -217,7 +217,7 @@ namespace USB4MultipleDevices
         private void UpdateInput(short deviceNo, byte input)
         {
             // Sub-item 6 holds the input port value.
-            if (lvDevices.Items[deviceNo].SubItems[6].Text != input.ToString("x2"))
+            if ((deviceNo < lvDevices.Items.Count) && (lvDevices.Items[deviceNo].SubItems[6].Text != input.ToString("x2")))
             {
                 lvDevices.Items[deviceNo].SubItems[6].Text = input.ToString("x2");
             }

@@ -38,8 +38,9 @@ namespace USB4.Tests
         [Fact]
         public void ListsEachBoardWithAddressCountsAndInput()
         {
-            // the scan writes the input as "FF", the first poll as "ff"
-            Assert.Equal(new[] { new[] { "0", "1", "10", "20", "30", "40", "03" }, new[] { "1", "2", "5", "6", "7", "8", "FF" } }, Rows().Select(row => row.Select(cell => cell.ToUpperInvariant()).ToArray()).ToArray());
+            // as the scan writes them, before a poll: the input in the case that the polls write
+            typeof(Form1).GetMethod("ScanForDevices", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, null);
+            Assert.Equal(new[] { new[] { "0", "1", "10", "20", "30", "40", "03" }, new[] { "1", "2", "5", "6", "7", "8", "ff" } }, Rows());
         }
 
         [Fact]
@@ -56,6 +57,19 @@ namespace USB4.Tests
             Assert.True(Shows(new[] { "0", "1", "10", "20", "30", "40", "03" }, new[] { "1", "2", "5", "6", "7", "8", "ff" }, new[] { "2", "4", "1", "2", "3", "4", "01" }));
             Bus.Set("2 5 6 7 8 255", "4 1 2 3 4 1");
             Assert.True(Shows(new[] { "0", "2", "5", "6", "7", "8", "ff" }, new[] { "1", "4", "1", "2", "3", "4", "01" }));
+        }
+
+        [Fact]
+        public void UpdatesOfABoardThatWentAreDroppedAfterTheRescan()
+        {
+            Bus.Set("1 10 20 30 40 3", "2 5 6 7 8 255", "4 1 2 3 4 1");
+            Assert.True(Bus.Until(() => Rows().Length == 3));
+            Bus.Set("1 10 20 30 40 3", "2 5 6 7 8 255");
+            Assert.True(Bus.Until(() => Rows().Length == 2));
+            // as the updates that the third board's poller queued before it stopped, run on the UI thread
+            typeof(Form1).GetMethod("m_USBInput_OnCountChanged", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { new USB4Wrapper.CountAndTimeChangeEventArgs(2, new uint[] { 9, 9, 9, 9 }, 0) });
+            typeof(Form1).GetMethod("m_USBInput_OnInputChanged", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { new USB4Wrapper.ByteChangeEventArgs(2, 9) });
+            Assert.True(Shows(new[] { "0", "1", "10", "20", "30", "40", "03" }, new[] { "1", "2", "5", "6", "7", "8", "ff" }));
         }
 
         [Fact]
