@@ -714,6 +714,8 @@ namespace USB4Wrapper
             {
                 try
                 {
+                    // A ForceUpdate that arrives during this pass is kept for the next one.
+                    bool bForced = mForceUpdate;
                     ReadEncoderCounts();
                     ReadAnalog();
                     ReadInput();
@@ -722,7 +724,10 @@ namespace USB4Wrapper
                     ReadFIFOBufferEnabledFlag();
                     // Cleared only after all six readers have run, so a ForceUpdate makes each
                     // subscribed event fire once in the same pass.
-                    mForceUpdate = false;
+                    if (bForced)
+                    {
+                        mForceUpdate = false;
+                    }
                     Thread.Sleep(Interval);
                 }
                 catch (Exception e)
@@ -800,7 +805,7 @@ namespace USB4Wrapper
 
         /// <summary>
         /// Reads the four counts only when OnCountChanged has subscribers, which saves driver calls
-        /// otherwise. Returns true once the block completes, whatever the read call returned.
+        /// otherwise. Returns false when the read fails or throws, else true once the block completes.
         /// </summary>
         private bool ReadEncoderCounts()
         {
@@ -814,14 +819,21 @@ namespace USB4Wrapper
                         UInt32[] counts = new UInt32[MAX_ENCODERS];
                         UInt32 timeStamp = 0;
                         bool bChanged = false;
+                        bool bRead;
 
                         if (mSynchronizedCapture)
                         {
-                            CaptureTimeAndCounts(counts, out timeStamp);
+                            bRead = CaptureTimeAndCounts(counts, out timeStamp);
                         }
                         else
                         {
-                            ReadUnlatchedTimeAndCounts(counts, out timeStamp);
+                            bRead = ReadUnlatchedTimeAndCounts(counts, out timeStamp);
+                        }
+                        // A failed read, e.g. of an unplugged board, leaves the cache as it was and
+                        // raises no event.
+                        if (!bRead)
+                        {
+                            return false;
                         }
                         // Updates the cache element by element. The event arguments receive the
                         // cached mCounts array rather than the local buffer.
@@ -843,8 +855,9 @@ namespace USB4Wrapper
                     }
                     result = true;
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
+                    mLastErrorString = "Failed to read USB4 encoder counts: " + ex.Message;
                 }
             }
             return result;
@@ -869,7 +882,7 @@ namespace USB4Wrapper
                             // Both ushort values are promoted to int before subtracting, so a drop
                             // cannot wrap around. For example, 90 − 100 gives −10, whose absolute
                             // value 10 is compared against the threshold.
-                            if ((Math.Abs(A2DReadingValue[A2DChannel] - mA2DValue[A2DChannel]) >= mA2DThreshold) || (mForceUpdate))
+                            if (result && ((Math.Abs(A2DReadingValue[A2DChannel] - mA2DValue[A2DChannel]) >= mA2DThreshold) || (mForceUpdate)))
                             {
                                 mA2DValue[A2DChannel] = A2DReadingValue[A2DChannel];
                                 changed = true;
@@ -964,7 +977,7 @@ namespace USB4Wrapper
                         // time. Comparing raw counts would register a change on every poll while
                         // data is buffered. For example, a raw count of 10 is stored as 12 and
                         // matches again on the next poll.
-                        if ((mIsFIFOEmpty!=newEmptyState) || ((!newEmptyState) && (mFIFOBufferCount != newBufferCount + 2)) || (mForceUpdate))
+                        if (result && ((mIsFIFOEmpty!=newEmptyState) || ((!newEmptyState) && (mFIFOBufferCount != newBufferCount + 2)) || (mForceUpdate)))
                         {
                             mIsFIFOEmpty = newEmptyState;
                             if (!newEmptyState)
@@ -1001,7 +1014,8 @@ namespace USB4Wrapper
                     if (OnFIFOBufferEnableChanged != null)
                     {
                         bool newEnabledState = IsFIFOEnabled();
-                        if ((mIsFIFOEnabled != newEnabledState) || (mForceUpdate))
+                        // A failed register read gives false, which is no state to report.
+                        if ((m_sLastResult == SUCCESS) && ((mIsFIFOEnabled != newEnabledState) || (mForceUpdate)))
                         {
                             mIsFIFOEnabled = newEnabledState;
                             OnFIFOBufferEnableChanged(
@@ -1200,7 +1214,11 @@ namespace USB4Wrapper
 		{
             digitalInputTriggeringFlags = DigitalInputTriggering.NothingSet;
             UInt32 registerValue=0;
-            short readResult = USB4_ReadRegister(m_sDeviceNo, USB4.INPUT_TRIGGER_CONTROL_REGISTER, out registerValue);
+            short readResult;
+            lock(mThisLock)
+            {
+                readResult = USB4_ReadRegister(m_sDeviceNo, USB4.INPUT_TRIGGER_CONTROL_REGISTER, out registerValue);
+            }
             if (readResult == SUCCESS)
             {
                 // The upper 16 bits of the register are dropped; only the enable and edge bytes
@@ -1673,8 +1691,8 @@ namespace USB4Wrapper
 		}
 
 		/// <summary>
-		/// An exception from the native call is recorded in LastErrorString, and the return value
-		/// then reflects the result stored before this call.
+		/// An exception from the native call is recorded in LastErrorString, LastError then reads
+		/// FATAL_ERROR and the call returns false.
 		/// </summary>
 		public bool ReadFIFOBuffer(ref Int32 iSize, UInt32[] uiTimeStampArray, UInt32[] uiCount0Array, UInt32[] uiCount1Array, UInt32[] uiCount2Array, UInt32[] uiCount3Array, byte[] yStatus0Array, byte[] yStatus1Array, byte[] yStatus2Array, byte[] yStatus3Array, byte[] yInputArray, byte[] yEStopArray, UInt32[] uiADC0Array, UInt32[] uiADC1Array, UInt32[] uiADC2Array, UInt32[] uiADC3Array, UInt32 uiReadTimeout)
 
@@ -1688,6 +1706,7 @@ namespace USB4Wrapper
                 catch(Exception e)
                 {
                     mLastErrorString = e.Message;
+                    m_sLastResult = FATAL_ERROR;
                 }
 			}
 			uiReadTimeout = 0;
@@ -2160,9 +2179,13 @@ namespace USB4Wrapper
 		/// </summary>
 		public void Shutdown()
 		{
-            // Stop waits at most one second for the poller.
+            // Stop waits at most one second for the poller. Should it still run, the lock keeps the
+            // release from overlapping one of its driver calls.
             Stop();
-            USB4_Shutdown();
+            lock(mThisLock)
+            {
+                USB4_Shutdown();
+            }
 		}
 
 		public bool StartAcquisition()

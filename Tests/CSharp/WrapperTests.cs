@@ -330,6 +330,10 @@ namespace USB4.Tests
             lock (seen) seen.Clear();
             usb4.ForceUpdate();
             Assert.True(Bus.Until(() => saw("count 101") && saw("input 4") && saw("output 3") && saw("enabled True")));
+            lock (seen) seen.Clear();
+            Bus.Set("# the board is unplugged: its reads fail and report no values");
+            Thread.Sleep(100);
+            lock (seen) Assert.Empty(seen);
             usb4.Stop();
             lock (seen) seen.Clear();
             Bus.Set("3 102 200 300 400 4 0 12 20 30 40", "7 1 2 3 4 0 1");
