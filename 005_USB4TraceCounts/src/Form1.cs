@@ -288,9 +288,15 @@ namespace USB4TraceCounts
          g.DrawLine(pen, 0, 0, picCanvas.ClientSize.Width, 0);
          g.DrawLine(pen, 0, 0, 0, picCanvas.ClientSize.Height);
 
-         g.DrawRectangle(new Pen(Color.Red, 1), 0, 0, picCanvas.ClientSize.Width - 10, picCanvas.ClientSize.Height - 10);
+         using (Pen border = new Pen(Color.Red, 1))
+         {
+            g.DrawRectangle(border, 0, 0, picCanvas.ClientSize.Width - 10, picCanvas.ClientSize.Height - 10);
+         }
 
-         g.DrawString("(0,0)", new Font("Arial", 12), Brushes.Black, new PointF(5, 5));
+         using (Font font = new Font("Arial", 12))
+         {
+            g.DrawString("(0,0)", font, Brushes.Black, new PointF(5, 5));
+         }
 
          // Scale model and view
          g.ScaleTransform(picCanvas.ClientSize.Width / (float)mScaledValues[0], picCanvas.ClientSize.Height / (float)mScaledValues[1]);
@@ -313,6 +319,7 @@ namespace USB4TraceCounts
             pen.EndCap = System.Drawing.Drawing2D.LineCap.Round;
 
             g.DrawPath(pen, path);
+            path.Dispose();
          }
 
          //Cleanup
@@ -621,10 +628,11 @@ namespace USB4TraceCounts
          UInt32[] count = new UInt32[2];
          UInt32[] previousCount = new UInt32[2];
          bool bSuccess = false;
+         StreamReader reader = null;
 
          try
          {
-            StreamReader reader = new StreamReader(txtLogFileName.Text);
+            reader = new StreamReader(txtLogFileName.Text);
 
             szLine = reader.ReadLine();
             if (szLine != null)
@@ -682,6 +690,15 @@ namespace USB4TraceCounts
          catch (Exception ex)
          {
             toolStripStatusLabel1.Text = "Caught exception reading log file: " + ex.ToString();
+         }
+         finally
+         {
+            // Also after an exception, e.g. a line of fewer than three columns, so the file is not
+            // left open.
+            if (reader != null)
+            {
+               reader.Close();
+            }
          }
       }
 

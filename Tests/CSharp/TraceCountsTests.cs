@@ -156,6 +156,12 @@ namespace USB4.Tests
                 Assert.Empty(Path());
                 Assert.Equal("Invalid file format.", Get<ToolStripStatusLabel>("toolStripStatusLabel1").Text);
             }
+
+            // a line of two columns ends the read in an exception, and the file is let go
+            File.WriteAllLines(logFile, new[] { "RecNo\tEncoder0\tEncoder1\tEncoder2\tEncoder3\tInput\tTimeStamp", "1\t4" });
+            Click("btnReadFile");
+            Assert.StartsWith("Caught exception reading log file", Get<ToolStripStatusLabel>("toolStripStatusLabel1").Text);
+            File.WriteAllText(logFile, "");
         }
     }
 }
