@@ -25,7 +25,6 @@ Public Class ListViewNF
         Dim bSuccess As Boolean = False
         '-- check if file exists ...
         Dim bExists As Boolean = System.IO.File.Exists(filePath)
-        Dim fs As StreamWriter
 
         Try
             With Me
@@ -50,13 +49,13 @@ Public Class ListViewNF
                     sb.AppendLine(line.Substring(0, (line.Length - 1)))
                 Next
 
-                '-- create a writer and open the file
-                fs = New StreamWriter(filePath, append)
-                ' Trim removes the newline left by the last AppendLine, and WriteLine puts one
-                ' back; "a,b\r\nc,d\r\n" ends as "a,b\r\nc,d" plus one newline.
-                fs.WriteLine(sb.ToString.Trim)
-                fs.Flush()
-                fs.Dispose()
+                '-- create a writer and open the file; it is disposed also when a write fails
+                Using fs As StreamWriter = New StreamWriter(filePath, append)
+                    ' Trim removes the newline left by the last AppendLine, and WriteLine puts one
+                    ' back; "a,b\r\nc,d\r\n" ends as "a,b\r\nc,d" plus one newline.
+                    fs.WriteLine(sb.ToString.Trim)
+                    fs.Flush()
+                End Using
             End With
 
             '-- return value ...
