@@ -39,11 +39,13 @@ namespace USB4WrapperEnums
       //Set the console's title with the name and version of this executable;
       Console.Title = ApplicationName + " " + System.Reflection.Assembly.GetExecutingAssembly().GetName().Version?.ToString();
 
+      USB4 myUSB4 = new USB4();
+      bool bInitialized = false;
+
       try
       {
-        USB4 myUSB4 = new USB4();
-
-        if (myUSB4.Initialize())
+        bInitialized = myUSB4.Initialize();
+        if (bInitialized)
         {
           Console.WriteLine("Found {0} USB4 device(s).\n", myUSB4.DeviceCount().ToString());
 
@@ -113,8 +115,8 @@ namespace USB4WrapperEnums
           Console.WriteLine("DigitalInputTrigger configuration read back as: {0}\n", digInputConfig_Read.ToString("F"));
 
 
-          // Shutdown is reached only when every call above succeeds; an exception jumps to the
-          // catch without calling it.
+          // Reached when every call above succeeds; after an exception the catch shuts the device
+          // down.
           myUSB4.Shutdown();
         }
         else
@@ -127,6 +129,10 @@ namespace USB4WrapperEnums
       {
         // Only the message is printed, so the stack trace and any inner exception are not shown.
         Console.WriteLine("Caught Exception: " + ex.Message);
+        if (bInitialized)
+        {
+          myUSB4.Shutdown();
+        }
       }
 
       Console.WriteLine("Press any key to exit.");
