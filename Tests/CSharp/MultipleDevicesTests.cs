@@ -30,6 +30,12 @@ namespace USB4.Tests
                 .Select(row => row.SubItems.Cast<ListViewItem.ListViewSubItem>().Select(cell => cell.Text).ToArray()).ToArray();
         }
 
+        /// <summary>A private method of the form, run on this, the UI thread.</summary>
+        private void Call(string method, params object[] args)
+        {
+            typeof(Form1).GetMethod(method, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, args);
+        }
+
         private bool Shows(params string[][] rows)
         {
             return Bus.Until(() => Rows().Length == rows.Length && Enumerable.Range(0, rows.Length).All(i => rows[i].SequenceEqual(Rows()[i])));
@@ -39,7 +45,7 @@ namespace USB4.Tests
         public void ListsEachBoardWithAddressCountsAndInput()
         {
             // as the scan writes them, before a poll: the input in the case that the polls write
-            typeof(Form1).GetMethod("ScanForDevices", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, null);
+            Call("ScanForDevices");
             Assert.Equal(new[] { new[] { "0", "1", "10", "20", "30", "40", "03" }, new[] { "1", "2", "5", "6", "7", "8", "ff" } }, Rows());
         }
 
@@ -67,8 +73,8 @@ namespace USB4.Tests
             Bus.Set("1 10 20 30 40 3", "2 5 6 7 8 255");
             Assert.True(Bus.Until(() => Rows().Length == 2));
             // as the updates that the third board's poller queued before it stopped, run on the UI thread
-            typeof(Form1).GetMethod("m_USBInput_OnCountChanged", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { new USB4Wrapper.CountAndTimeChangeEventArgs(2, new uint[] { 9, 9, 9, 9 }, 0) });
-            typeof(Form1).GetMethod("m_USBInput_OnInputChanged", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { new USB4Wrapper.ByteChangeEventArgs(2, 9) });
+            Call("m_USBInput_OnCountChanged", new USB4Wrapper.CountAndTimeChangeEventArgs(2, new uint[] { 9, 9, 9, 9 }, 0));
+            Call("m_USBInput_OnInputChanged", new USB4Wrapper.ByteChangeEventArgs(2, 9));
             Assert.True(Shows(new[] { "0", "1", "10", "20", "30", "40", "03" }, new[] { "1", "2", "5", "6", "7", "8", "ff" }));
         }
 
@@ -90,14 +96,13 @@ namespace USB4.Tests
         {
             var devices = Bus.Control<List<USB4Device>>(form, "mDevices");
             USB4Device first = devices[0];
-            MethodInfo process = typeof(Form1).GetMethod("ProcessHardwareEvent", BindingFlags.Instance | BindingFlags.NonPublic);
             foreach (string dependent in new[] { @"USB\VID_046D&PID_C077\5&1", @"USB\VID_09C9&PID_0044\1" })
             {
                 var target = new ManagementBaseObject("Win32_USBControllerDevice");
                 target.Properties.Add("Dependent", dependent);
                 var arrived = new ManagementBaseObject("__InstanceCreationEvent");
                 arrived.Properties.Add("TargetInstance", target);
-                process.Invoke(form, new object[] { new EventArrivedEventArgs(arrived) });
+                Call("ProcessHardwareEvent", new EventArrivedEventArgs(arrived));
                 Assert.Equal(dependent.Contains("09C9"), !devices.Contains(first));
             }
         }
