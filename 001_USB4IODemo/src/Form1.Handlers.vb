@@ -22,7 +22,7 @@ Partial Class Form1
         mInputTriggerStatus = New PictureBox() {picInputTriggerStatus0, picInputTriggerStatus1, picInputTriggerStatus2, picInputTriggerStatus3, picInputTriggerStatus4, picInputTriggerStatus5, picInputTriggerStatus6, picInputTriggerStatus7}
         mInputTriggerCheckBox = New CheckBox() {chkTriggerOnInputBit0, chkTriggerOnInputBit1, chkTriggerOnInputBit2, chkTriggerOnInputBit3, chkTriggerOnInputBit4, chkTriggerOnInputBit5, chkTriggerOnInputBit6, chkTriggerOnInputBit7}
         mCaptureEnabledCheckBox = New CheckBox() {chkCaptureEnabled0, chkCaptureEnabled1, chkCaptureEnabled2, chkCaptureEnabled3}
-        mRisingEdegeOption = New RadioButton() {optRisingEdge0, optRisingEdge1, optRisingEdge2, optRisingEdge3, optRisingEdge4, optRisingEdge5, optRisingEdge6, optRisingEdge7}
+        mRisingEdgeOption = New RadioButton() {optRisingEdge0, optRisingEdge1, optRisingEdge2, optRisingEdge3, optRisingEdge4, optRisingEdge5, optRisingEdge6, optRisingEdge7}
         mPrevCounts = New UInteger(3) {}
         mMaxListCount = nudMaxListCount.Value
 
@@ -39,7 +39,7 @@ Partial Class Form1
             If mUSB4.GetDigitalInputTriggerConfig(enable, rising) Then
                 For i As Integer = 0 To 7
                     mInputTriggerCheckBox(i).Checked = enable(i)
-                    mRisingEdegeOption(i).Checked = rising(i)
+                    mRisingEdgeOption(i).Checked = rising(i)
                 Next
             End If
             For i As Short = 0 To 3
@@ -171,7 +171,7 @@ Partial Class Form1
         If Writing AndAlso mUSB4.GetDigitalInputTriggerConfig(enable, rising) Then
             Dim bit As Short = BitOf(sender)
             enable(bit) = mInputTriggerCheckBox(bit).Checked
-            rising(bit) = mRisingEdegeOption(bit).Checked
+            rising(bit) = mRisingEdgeOption(bit).Checked
             mUSB4.SetDigitalInputTriggerConfig(enable, rising)
         End If
     End Sub

@@ -26,7 +26,7 @@ Partial Public Class Form1
     Private mInputTriggerStatus() As PictureBox
     Private mInputTriggerCheckBox() As CheckBox
     Private mCaptureEnabledCheckBox() As CheckBox
-    Private mRisingEdegeOption() As RadioButton
+    Private mRisingEdgeOption() As RadioButton
 
     ''' <summary>
     ''' Overflow checking is on by default in Visual Basic, so incrementing this past
