@@ -7,8 +7,8 @@ Imports System.Text
 ''' designer sets to 10 ms; the timer starts only after the device initializes.
 ''' </summary>
 Public Class Form1
-    Private Const EXCEL_FILE_FILTER As String = "Text Files (*.txt)|*.txt|All Files (*.*)|*.*"
-    Private Const EXCEL_FILE_EXTENSION As String = ".txt"
+    Private Const TEXT_FILE_FILTER As String = "Text Files (*.txt)|*.txt|All Files (*.*)|*.*"
+    Private Const TEXT_FILE_EXTENSION As String = ".txt"
 
 
     Private mUSB4 As USB4
@@ -158,7 +158,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Dim uiCounts(3) As UInteger
-        Dim uiStatus As UInteger
+        Dim uiTimeStamp As UInteger
         Dim i As Integer
         Dim uiBufferCount As UInteger
         Dim iNumOfSamplesCollected As Integer
@@ -219,7 +219,7 @@ Public Class Form1
                     Next iSample
                 End If
             Else
-                If mUSB4.ReadTimeAndCounts(uiCounts, uiStatus) = True Then
+                If mUSB4.ReadTimeAndCounts(uiCounts, uiTimeStamp) = True Then
                     For i = 0 To 3
                         If mPrevCounts(i) <> uiCounts(i) Then
                             mPrevCounts(i) = uiCounts(i)
@@ -229,7 +229,7 @@ Public Class Form1
                 End If
             End If
         Else
-            If mUSB4.CaptureTimeAndCounts(uiCounts, uiStatus) = True Then
+            If mUSB4.CaptureTimeAndCounts(uiCounts, uiTimeStamp) = True Then
                 For i = 0 To 3
                     If mPrevCounts(i) <> uiCounts(i) Then
                         mPrevCounts(i) = uiCounts(i)
@@ -266,13 +266,13 @@ Public Class Form1
 
     Private Sub txtPreset_TextChanged(sender As Object, e As EventArgs) Handles txtPreset0.TextChanged, txtPreset1.TextChanged, txtPreset2.TextChanged, txtPreset3.TextChanged
         Dim txtSender As TextBox = sender
-        Dim uiModeRegister As UInteger
+        Dim uiPresetValue As UInteger
 
 
         If mUSB4 IsNot Nothing Then
             ' Unlike the control register, the preset is read as decimal.
-            If UInteger.TryParse(txtSender.Text, uiModeRegister) Then
-                mUSB4.SetPresetValue(txtSender.Tag, uiModeRegister)
+            If UInteger.TryParse(txtSender.Text, uiPresetValue) Then
+                mUSB4.SetPresetValue(txtSender.Tag, uiPresetValue)
             End If
         End If
     End Sub
@@ -302,7 +302,7 @@ Public Class Form1
         'Set the properties of the save file dialog
         SaveFileDialog1.Title = "Where do you want to save the log file?"
         SaveFileDialog1.InitialDirectory = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal)
-        SaveFileDialog1.Filter = EXCEL_FILE_FILTER
+        SaveFileDialog1.Filter = TEXT_FILE_FILTER
         SaveFileDialog1.RestoreDirectory = True
         SaveFileDialog1.FileName = "USB4 Logfile.txt"
 
