@@ -12,12 +12,12 @@ namespace USB4CSharpCodeExamples
             {
                 Assembly assembly = Assembly.GetEntryAssembly();
                 var attributes = assembly.GetCustomAttributes(typeof(AssemblyTitleAttribute), false);
-                AssemblyTitleAttribute titleAttribute = (AssemblyTitleAttribute)(attributes[0]);
-                string versionString = titleAttribute.Title;
+                AssemblyTitleAttribute titleAttribute = (AssemblyTitleAttribute)attributes[0];
+                string applicationTitle = titleAttribute.Title;
                 // A blank title falls back to the assembly's simple name, so the window title is
                 // never left without a name.
-                if( string.IsNullOrWhiteSpace( versionString ) ) versionString = assembly.GetName().Name;
-                return versionString;
+                if( string.IsNullOrWhiteSpace( applicationTitle ) ) applicationTitle = assembly.GetName().Name;
+                return applicationTitle;
             }
         }
 
@@ -29,11 +29,10 @@ namespace USB4CSharpCodeExamples
             try
             {
                 USB4 usb4Device = new USB4();
-                bool result = usb4Device.Initialize();
-                if (result)
+                if (usb4Device.Initialize())
                 {
                     Console.WriteLine("Found {0} USB4 device(s).", usb4Device.DeviceCount().ToString());
-                    uint[] encoderCounts = new uint[4];
+                    uint[] encoderCounts = new uint[USB4.MAX_ENCODERS];
                     uint timestamp = 0;
 
                     // When the capture returns false, nothing is printed and the program goes
