@@ -139,10 +139,10 @@ namespace USB4MultipleDevices
 
                 // Row i is added for device index i. Count and input events later use DeviceNo as
                 // the row index, relying on this order.
-                ListViewItem lvItem = lvDevices.Items.Add(mDevices[i].DeviceNo.ToString(), (int)mDevices[i].Address);
+                ListViewItem lvItem = lvDevices.Items.Add(mDevices[i].DeviceNo.ToString(), mDevices[i].Address);
                 lvItem.Tag = mDevices[i];
                 lvItem.SubItems.Add(mDevices[i].Address.ToString());
-                for (short nEncoderNo = 0; nEncoderNo < 4; nEncoderNo++)
+                for (short nEncoderNo = 0; nEncoderNo < USB4.MAX_ENCODERS; nEncoderNo++)
                 {
                     lvItem.SubItems.Add(mDevices[i].Count(nEncoderNo).ToString());
                 }
@@ -187,7 +187,7 @@ namespace USB4MultipleDevices
         {
             // Encoder n is shown in sub-item 2 + n, since sub-items 0 and 1 hold the device number
             // and address. An update queued by a board that a rescan removed has no row left.
-            for (short i = 0; (i < 4) && (deviceNo < lvDevices.Items.Count); i++)
+            for (short i = 0; (i < USB4.MAX_ENCODERS) && (deviceNo < lvDevices.Items.Count); i++)
             {
                 // Writing only changed cells avoids re-setting text on every 50 ms poll.
                 if (lvDevices.Items[deviceNo].SubItems[2 + i].Text != counts[i].ToString())
