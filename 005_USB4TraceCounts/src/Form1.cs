@@ -22,7 +22,7 @@ namespace USB4TraceCounts
       /// </summary>
       private const double USB4_TIMESTAMP_NS_DELTA = 1.0000000000 / 48000000;  //Time period for USB4 timestamp in seconds
 
-      private Label[] mlblCounts = new Label[4];
+      private Label[] mlblCounts = new Label[USB4.MAX_ENCODERS];
 
       private uint[] mCounts = null;
 
@@ -93,7 +93,7 @@ namespace USB4TraceCounts
             txtLogFileName.Text = USB4TraceCounts.Properties.Settings.Default.LogFile;
 
             mUSB4 = new USB4();
-            mCounts = new uint[4];
+            mCounts = new uint[USB4.MAX_ENCODERS];
             mScaledValues = new uint[] { 499, 499, 499, 499 };
 
             if (mUSB4.Initialize())
@@ -119,7 +119,7 @@ namespace USB4TraceCounts
                mUSB4.OnCountChanged += mUSB4_OnCountChanged;
                mUSB4.OnFIFOBufferCountChanged += mUSB4_OnFIFOBufferCountChanged;
                
-               for (short i = 0; i < 4; i++)
+               for (short i = 0; i < USB4.MAX_ENCODERS; i++)
                {
                   mUSB4.SetTriggerOnIncrease(i, true);  //enable fifo buffer
                   mUSB4.SetTriggerOnDecrease(i, true);  //enable fifo buffer
