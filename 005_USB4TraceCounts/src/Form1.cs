@@ -182,17 +182,14 @@ namespace USB4TraceCounts
          {
             if (mFIFOBufferCount != args.Count)
             {
-               if (mFIFOBufferCount != args.Count)
-               {
-                  lblSamplesBuffered.Text = args.Count.ToString();
-                  mFIFOBufferCount = args.Count;
+               lblSamplesBuffered.Text = args.Count.ToString();
+               mFIFOBufferCount = args.Count;
 
-                  // While capturing, every change in the buffered count drains the device FIFO to
-                  // the log file.
-                  if (mCollectingData)
-                  {
-                     SaveCollectedDataToFile();
-                  }
+               // While capturing, every change in the buffered count drains the device FIFO to
+               // the log file.
+               if (mCollectingData)
+               {
+                  SaveCollectedDataToFile();
                }
             }
          }
@@ -469,9 +466,6 @@ namespace USB4TraceCounts
          {
             toolStripStatusLabel1.Text = "Exception: " + ex.Message;
          }
-
-         txtLogFileName.Enabled = true;
-         btnSetLogFileName.Enabled = true;
 
          txtLogFileName.Enabled = true;
          btnSetLogFileName.Enabled = true;
