@@ -15,7 +15,7 @@ namespace USB4Wrapper
         /// <summary>
         /// Always four elements, whatever the length of the array passed to the constructor.
         /// </summary>
-        private UInt32[] mCounts = new UInt32[4];
+        private UInt32[] mCounts = new UInt32[USB4.MAX_ENCODERS];
 
         /// <summary>
         /// Initialize the CountAndTimeChangeEventArgs class.
@@ -29,7 +29,7 @@ namespace USB4Wrapper
             // Copies exactly four counts, so a counts array shorter than four throws
             // IndexOutOfRangeException and extra entries are ignored. A null array throws
             // NullReferenceException.
-            for (short i = 0; i < 4; i++)
+            for (short i = 0; i < USB4.MAX_ENCODERS; i++)
             {
                 mCounts[i] =  counts[i];
             }

@@ -51,9 +51,9 @@ namespace USB4Wrapper
 		/// Baud selector bytes. They are codes passed to the device, not baud rates, so 255 selects
 		/// 115200.
 		/// </summary>
-		public const int RS232_BAUDBYTE_9600 = ((byte)(0));
-		public const int RS232_BAUDBYTE_19200 = ((byte)(1));
-		public const int RS232_BAUDBYTE_115200 = ((byte)(255));
+		public const int RS232_BAUDBYTE_9600 = 0;
+		public const int RS232_BAUDBYTE_19200 = 1;
+		public const int RS232_BAUDBYTE_115200 = 255;
 
 		/// <summary>
 		/// 2^24 − 1, the top value of a 24-bit counter, which is MAX_INC_COUNTS − 1.
@@ -466,12 +466,12 @@ namespace USB4Wrapper
             /// </summary>
             public static FIFOBufferRecord Create()
             {
-                FIFOBufferRecord mystruct = new FIFOBufferRecord();
-                mystruct.Header = new byte[6];
-                mystruct.Count = new uint[USB4.MAX_ENCODERS];
-                mystruct.Status = new byte[USB4.MAX_ENCODERS];
-                mystruct.ADC = new UInt16[USB4.MAX_ADC_CHANNELS];
-                return mystruct;
+                FIFOBufferRecord record = new FIFOBufferRecord();
+                record.Header = new byte[6];
+                record.Count = new uint[USB4.MAX_ENCODERS];
+                record.Status = new byte[USB4.MAX_ENCODERS];
+                record.ADC = new UInt16[USB4.MAX_ADC_CHANNELS];
+                return record;
             }
 
             /// <summary>
@@ -480,15 +480,15 @@ namespace USB4Wrapper
             /// </summary>
             public static FIFOBufferRecord[] CreateArray(int numberOfElements)
             {
-                FIFOBufferRecord [] mystruct = new FIFOBufferRecord[numberOfElements];
+                FIFOBufferRecord [] records = new FIFOBufferRecord[numberOfElements];
                 for (int i = 0; i < numberOfElements; i++)
                 {
-                    mystruct[i].Header = new byte[6];
-                    mystruct[i].Count = new uint[USB4.MAX_ENCODERS];
-                    mystruct[i].Status = new byte[USB4.MAX_ENCODERS];
-                    mystruct[i].ADC = new UInt16[USB4.MAX_ADC_CHANNELS];
+                    records[i].Header = new byte[6];
+                    records[i].Count = new uint[USB4.MAX_ENCODERS];
+                    records[i].Status = new byte[USB4.MAX_ENCODERS];
+                    records[i].ADC = new UInt16[USB4.MAX_ADC_CHANNELS];
                 }
-                return mystruct;
+                return records;
             }
         }
 
@@ -1262,9 +1262,9 @@ namespace USB4Wrapper
 		{
             lock (mThisLock)
             {
-                byte temp = 0;
-                m_sLastResult = USB4_GetEStopBit(m_sDeviceNo, out temp);
-                isEStopped = ((temp != 0) ? true : false);
+                byte yEStopBit = 0;
+                m_sLastResult = USB4_GetEStopBit(m_sDeviceNo, out yEStopBit);
+                isEStopped = (yEStopBit != 0);
             }
 			return (m_sLastResult == SUCCESS);
 		}
