@@ -52,18 +52,18 @@ namespace USB4WrapperEnums
           //There are many different 'control modes' available
           USB4.EncoderControlMode mode1 = (USB4.EncoderControlMode)0x14C000;
 
-          short iDevIndex1 = 0;
-          myUSB4.SetControlMode(iDevIndex1, mode1);
+          short iEncoder0 = 0;
+          myUSB4.SetControlMode(iEncoder0, mode1);
 
           //Ask the USB4 device for the control mode it is currently in see below for alternative using USB4.EncoderControlMode
           uint iControlReadback1;
-          myUSB4.GetControlMode(iDevIndex1, out iControlReadback1);
+          myUSB4.GetControlMode(iEncoder0, out iControlReadback1);
 
           // Turns the raw register readback into named masks so the enum prints as flag names
           // rather than a number.
           USB4.EncoderControlMode usbReadbackMode1 = ConvertHexToEncoderControlMode(iControlReadback1);
 
-          Console.WriteLine("Encoder 0 control mode set to 0x{0}.", ((USB4.EncoderControlMode)mode1).ToString("x"));
+          Console.WriteLine("Encoder 0 control mode set to 0x{0}.", mode1.ToString("x"));
           Console.WriteLine("Encoder 0 control mode read back as 0x{0}.", iControlReadback1.ToString("X8"));
           Console.WriteLine("\t0x{0} converted to USB4.EncoderControlMode Enum: {1}.\n", iControlReadback1.ToString("X8"),usbReadbackMode1.ToString());
 
@@ -73,25 +73,25 @@ namespace USB4WrapperEnums
           USB4.EncoderControlMode mode2 = mode1;
           // Encoder 1 keeps every bit of mode1 and ORs in the extra masks, so its readback should
           // always contain mode1's bits plus these.
-          mode2 |= (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerCaptureEnabled
-            | (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerDecrease
-            | (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerIncrease
-            | (USB4.EncoderControlMode)USB4.EncoderControlMode.DataTriggerIndex;
+          mode2 |= USB4.EncoderControlMode.DataTriggerCaptureEnabled
+            | USB4.EncoderControlMode.DataTriggerDecrease
+            | USB4.EncoderControlMode.DataTriggerIncrease
+            | USB4.EncoderControlMode.DataTriggerIndex;
 
-          short iDevIndex2 = 1;
+          short iEncoder1 = 1;
           // Encoder 1 takes the uint overload, encoder 0 the enum overload; both receive the same
           // bit pattern.
-          myUSB4.SetControlMode(iDevIndex2, (uint)mode2);
+          myUSB4.SetControlMode(iEncoder1, (uint)mode2);
 
           //Ask the USB4 device for the control mode it is currently in see below for alternative using USB4.EncoderControlMode
           uint iControlReadback2;
-          myUSB4.GetControlMode(iDevIndex2, out iControlReadback2);
+          myUSB4.GetControlMode(iEncoder1, out iControlReadback2);
 
           // Alternative method is to get USB4.EncoderControlMode for the encoder specified
           USB4.EncoderControlMode controlMode2;
           // The enum overload returns the mode already typed, so no conversion helper is needed
           // for encoder 1.
-          myUSB4.GetControlMode((short)iDevIndex2, out controlMode2);
+          myUSB4.GetControlMode(iEncoder1, out controlMode2);
 
 
           Console.WriteLine("Encoder 1 control mode set to 0x{0}.", mode2.ToString("x"));
@@ -167,7 +167,7 @@ namespace USB4WrapperEnums
     public static USB4.EncoderControlMode ConvertHexToEncoderControlMode(uint hexValue)
     {
       // Starts with no flags set, so a readback with none of the tested bits yields 0.
-      USB4.EncoderControlMode result = (USB4.EncoderControlMode)0; //set the starting result to 0
+      USB4.EncoderControlMode result = USB4.EncoderControlMode.NothingSet; //set the starting result to 0
 
       //test flags
       if ((hexValue & 0x10u) == 0x10u) { result |= USB4.EncoderControlMode.IndexEnableOnMatch; }
@@ -184,26 +184,26 @@ namespace USB4WrapperEnums
       if ((hexValue & 0x1000u) == 0x1000u) { result |= USB4.EncoderControlMode.DataTriggerIncrease; }
       if ((hexValue & 0x2000u) == 0x2000u) { result |= USB4.EncoderControlMode.DataTriggerDecrease; }
 
-      //count termination
+      //quadrature
       if ((hexValue & 0xC000u) == 0xC000u) { result |= USB4.EncoderControlMode.QuadratureX4; }
       else if ((hexValue & 0x4000u) == 0x4000u) { result |= USB4.EncoderControlMode.QuadratureX1; }
       else if ((hexValue & 0x8000u) == 0x8000u) { result |= USB4.EncoderControlMode.QuadratureX2; }
 
-      //latch edge
+      //counter mode
       if ((hexValue & 0x30000u) == 0x30000u) { result |= USB4.EncoderControlMode.CounterModeModuloN; }
       else if ((hexValue & 0x10000u) == 0x10000u) { result |= USB4.EncoderControlMode.CounterModeRangeLimit; }
       else if ((hexValue & 0x20000u) == 0x20000u) { result |= USB4.EncoderControlMode.CounterModeNonRecycle; }
 
-      //latch control
+      //counter enable, B direction and index enable
       if ((hexValue & 0x40000u) == 0x40000u) { result |= USB4.EncoderControlMode.CounterEnabled; }
       // Bits 0x40000, 0x80000 and 0x100000 are tested independently, so a readback with more than
-      // one of them set gets every matching latch-control mask.
+      // one of them set gets every matching mask.
       if ((hexValue & 0x80000u) == 0x80000u) { result |= USB4.EncoderControlMode.InvertBDirection; }
       if ((hexValue & 0x100000u) == 0x100000u) { result |= USB4.EncoderControlMode.IndexEnabled; }
 
-      //open collector
+      //index invert, preset on index and capture
       if ((hexValue & 0x200000u) == 0x200000u) { result |= USB4.EncoderControlMode.IndexInvert; }
-      // The three open-collector bits are independent, so a value like 0xE00000 maps to all three
+      // These three bits are independent, so a value like 0xE00000 maps to all three
       // masks at once.
       if ((hexValue & 0x400000u) == 0x400000u) { result |= USB4.EncoderControlMode.IndexPresetOn; }
       if ((hexValue & 0x800000u) == 0x800000u) { result |= USB4.EncoderControlMode.DataTriggerCaptureEnabled; }
@@ -218,7 +218,7 @@ namespace USB4WrapperEnums
     public static USB4.EncoderControlMode ConvertHexToEncoderControlMode_version2(uint hexValue)
     {
       // Mask off the non-control bits in the hex representation of the EncoderControlMode
-      return (USB4.EncoderControlMode)(hexValue & 0xFFFF90u);
+      return (USB4.EncoderControlMode)hexValue & USB4.EncoderControlMode.AllControlBitsMask;
     }
   }
 
