@@ -672,8 +672,6 @@ namespace USB4TraceCounts
                }
             }
 
-            reader.Close();
-
             if (!bSuccess)
             {
                toolStripStatusLabel1.Text = "Invalid file format.";
@@ -687,8 +685,8 @@ namespace USB4TraceCounts
          }
          finally
          {
-            // Also after an exception, e.g. a line of fewer than three columns, so the file is not
-            // left open.
+            // Closes the file in one place, also after an exception, e.g. a line of fewer than
+            // three columns, so it is not left open.
             if (reader != null)
             {
                reader.Close();
